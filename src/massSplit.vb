@@ -31,8 +31,9 @@ Public Class massSplit
             Dim tmp_count As Integer
 
             Dim tmpSavepath As String = ""
-            extrDialog.ShowDialog()
-            tmpSavepath = extrDialog.SelectedPath
+            If extrDialog.ShowDialog() = DialogResult.OK Then
+                tmpSavepath = extrDialog.SelectedPath
+            End If
 
             ' An empty path means no folder was chosen, so nothing is read or written.
             If tmpSavepath <> "" Then
@@ -43,7 +44,7 @@ Public Class massSplit
                 If Not baseFull.EndsWith(Path.DirectorySeparatorChar.ToString) Then
                     baseFull = baseFull & Path.DirectorySeparatorChar
                 End If
-                Dim MyStream As FileStream = New FileStream(tFileName.Text, FileMode.Open)
+                Dim MyStream As FileStream = New FileStream(tFileName.Text, FileMode.Open, FileAccess.Read)
                 Dim tmpData As BinaryReader = New BinaryReader(MyStream)
                 ' The first Int32 is skipped. The second is the entry count.
                 tmpData.ReadInt32()

@@ -24,13 +24,13 @@ Public Class FormJobTests
     End Sub
 
     ''' <summary>
-    ''' Clicks the button while a timer accepts any modal dialog that the click opens.
+    ''' Clicks the button while a timer accepts, or else cancels, any modal dialog that the click opens.
     ''' </summary>
-    Private Shared Sub ClickAcceptingDialogs(ByVal owner As Form, ByVal button As Button)
+    Private Shared Sub ClickAnsweringDialogs(ByVal owner As Form, ByVal button As Button, ByVal accept As Boolean)
         Using timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
                                        Dim modal As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot owner AndAlso f.Modal AndAlso f.AcceptButton IsNot Nothing)
-                                       If modal IsNot Nothing Then modal.AcceptButton.PerformClick()
+                                       If modal IsNot Nothing Then Call If(accept, modal.AcceptButton, modal.CancelButton).PerformClick()
                                    End Sub
             timer.Start()
             button.PerformClick()
@@ -62,13 +62,21 @@ Public Class FormJobTests
             form.Show()
             ChooseFile(form.massDialog, massPath)
             form.extrDialog.SelectedPath = outDir
-            ClickAcceptingDialogs(form, form.bFileSplt)
+            ' Another program holds the archive open for reading meanwhile.
+            Using File.Open(massPath, FileMode.Open, FileAccess.Read, FileShare.Read)
+                ClickAnsweringDialogs(form, form.bFileSplt, True)
+            End Using
             Assert.Equal("분할완료", form.tRultText.Text)
+            Assert.Equal(data(0), File.ReadAllBytes(Path.Combine(outDir, "a.txt")))
+            Assert.Equal(data(1), File.ReadAllBytes(Path.Combine(outDir, "b.bin")))
+            Assert.Equal(2, Directory.GetFiles(outDir).Length)
+            Assert.False(File.Exists(Path.Combine(dir, "x")))
+
+            ' A second split whose folder dialog is cancelled writes nothing, though the folder is still selected.
+            Array.ForEach(Directory.GetFiles(outDir), AddressOf File.Delete)
+            ClickAnsweringDialogs(form, form.bFileSplt, False)
+            Assert.Empty(Directory.GetFiles(outDir))
         End Using
-        Assert.Equal(data(0), File.ReadAllBytes(Path.Combine(outDir, "a.txt")))
-        Assert.Equal(data(1), File.ReadAllBytes(Path.Combine(outDir, "b.bin")))
-        Assert.Equal(2, Directory.GetFiles(outDir).Length)
-        Assert.False(File.Exists(Path.Combine(dir, "x")))
     End Sub
 
     <Fact>
@@ -76,7 +84,7 @@ Public Class FormJobTests
         Using form As New massSplit()
             form.Show()
             form.extrDialog.SelectedPath = dir
-            ClickAcceptingDialogs(form, form.bFileSplt)
+            ClickAnsweringDialogs(form, form.bFileSplt, True)
             Assert.Equal("MASS파일을 불러오세요", form.tRultText.Text)
         End Using
         Assert.Empty(Directory.GetFileSystemEntries(dir))
