@@ -18,13 +18,13 @@ Public Class msdExtr
     Private Sub bFileSplit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bFileExtr.Click
         If sFileName <> "" Then
             ' The reader decodes UTF-16, so each ReadChars char consumes 2 bytes.
-            Dim MyStream As FileStream = New FileStream(sFileName, FileMode.Open)
+            Dim MyStream As FileStream = New FileStream(sFileName, FileMode.Open, FileAccess.Read)
             Dim tmpData As BinaryReader = New BinaryReader(MyStream, System.Text.Encoding.Unicode)
             Dim SaveStream As FileStream
             Dim SaveText As StreamWriter
             ' The text file goes beside the script with the last extension replaced, so a.msd
             ' becomes a.txt.
-            Dim savePath As String = sFileName.Substring(0, sFileName.LastIndexOf(".")) + ".txt"
+            Dim savePath As String = Path.ChangeExtension(sFileName, ".txt")
             Dim sTextIndex As String, sCheck1 As String, sTextName2 As String, sCheck2 As String
             Dim nLength As Long
             Dim nCount As Integer
