@@ -8,7 +8,7 @@ Public Class massSplit
     ''' Clears the previous selection first, so that if the dialog is cancelled no earlier file name
     ''' is left to split.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bFileOpen.Click
+    Private Sub bFileOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bFileOpen.Click
         sFileName = ""
         sFilePath = ""
         tFileName.Text = ""
@@ -105,7 +105,7 @@ Public Class massSplit
         Return fstr
     End Function
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub massSplit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Width = 349
         Me.Height = 107
         tFileName.Location = New Point(2, 4)

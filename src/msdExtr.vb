@@ -15,7 +15,7 @@ Public Class msdExtr
         sFileName = tFileName.Text
     End Sub
 
-    Private Sub bFileSplit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bFileExtr.Click
+    Private Sub bFileExtr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bFileExtr.Click
         If sFileName <> "" Then
             ' The reader decodes UTF-16, so each ReadChars char consumes 2 bytes.
             Dim MyStream As FileStream = New FileStream(sFileName, FileMode.Open, FileAccess.Read)
@@ -88,7 +88,7 @@ Public Class msdExtr
         End If
     End Sub
 
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub msdExtr_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Width = 349
         Me.Height = 87
         tFileName.Location = New Point(2, 4)
