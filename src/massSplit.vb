@@ -24,11 +24,11 @@ Public Class massSplit
 
     Private Sub bFileSplit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bFileSplt.Click
         If sFileName <> "" Then
-            Dim fino_start As Integer
+            Dim entry_count As Integer
             Dim pointer_start As ArrayList
             Dim pointer_size As ArrayList
             Dim pointer_name As ArrayList
-            Dim tmp_count As Integer
+            Dim data_start As Integer
 
             Dim tmpSavepath As String = ""
             If extrDialog.ShowDialog() = DialogResult.OK Then
@@ -48,11 +48,11 @@ Public Class massSplit
                 Dim tmpData As BinaryReader = New BinaryReader(MyStream)
                 ' The first Int32 is skipped. The second is the entry count.
                 tmpData.ReadInt32()
-                fino_start = tmpData.ReadInt32()
+                entry_count = tmpData.ReadInt32()
                 pointer_start = New ArrayList
                 pointer_name = New ArrayList
                 pointer_size = New ArrayList
-                For i As Integer = 0 To fino_start - 1
+                For i As Integer = 0 To entry_count - 1
                     pointer_start.Add(tmpData.ReadInt32())
                     pointer_size.Add(tmpData.ReadInt32())
                     ' Each entry is Int32 offset, Int32 size and a 32-char name. The 40-byte entry
@@ -62,10 +62,10 @@ Public Class massSplit
                 Next
                 ' Entry offsets count from the end of the table: 8 header bytes plus 40 per entry.
                 ' For example, 3 entries put the data at 128.
-                tmp_count = 40 * pointer_start.Count + 8
+                data_start = 40 * pointer_start.Count + 8
                 For h As Integer = 0 To pointer_start.Count - 1
                     tRultText.Text = pointer_name(h) & "....."
-                    MyStream.Position = Val(pointer_start(h)) + tmp_count
+                    MyStream.Position = Val(pointer_start(h)) + data_start
                     Dim tmpData_B(pointer_size(h)) As Byte
                     tmpData_B = tmpData.ReadBytes(pointer_size(h))
                     Dim outPath As String = Path.GetFullPath(Path.Combine(tmpSavepath, pointer_name(h).ToString))

@@ -25,7 +25,7 @@ Public Class msdExtr
             ' The text file goes beside the script with the last extension replaced, so a.msd
             ' becomes a.txt.
             Dim savePath As String = Path.ChangeExtension(sFileName, ".txt")
-            Dim sTextIndex As String, sCheck1 As String, sTextName2 As String, sCheck2 As String
+            Dim sTextID As String, sCheck1 As String, sTextName2 As String, sTextOffset As String
             Dim nLength As Long
             Dim nCount As Integer
 
@@ -34,49 +34,49 @@ Public Class msdExtr
             MyStream.Position = 8
             nCount = tmpData.ReadInt32()
             MyStream.Position = 16
-            Dim pointer_start As ArrayList
+            Dim pointer_id As ArrayList
             Dim pointer_check As ArrayList
             Dim pointer_2name As ArrayList
-            Dim pointer_size As ArrayList
-            pointer_start = New ArrayList
+            Dim pointer_offset As ArrayList
+            pointer_id = New ArrayList
             pointer_check = New ArrayList
             pointer_2name = New ArrayList
-            pointer_size = New ArrayList
+            pointer_offset = New ArrayList
             For i As Integer = 0 To nCount - 1
-                pointer_start.Add(tmpData.ReadInt32())
+                pointer_id.Add(tmpData.ReadInt32())
                 ' Each entry is an Int32 ID, two Int16 fields and an Int32 offset where its text
                 ' starts.
                 pointer_check.Add(tmpData.ReadInt16())
                 pointer_2name.Add(tmpData.ReadInt16())
-                pointer_size.Add(tmpData.ReadInt32())
+                pointer_offset.Add(tmpData.ReadInt32())
             Next
             SaveStream = New FileStream(savePath, FileMode.Create)
             SaveText = New StreamWriter(SaveStream, System.Text.Encoding.Unicode)
             SaveText.WriteLine("@INFO [대사갯수::" & nCount & "-INDEX/대사ID/고정/고정/대사포인터/대사]")
-            sTextIndex = ""
+            sTextID = ""
             sCheck1 = ""
             sTextName2 = ""
-            sCheck2 = ""
+            sTextOffset = ""
             Dim schr() As Char
             For h As Integer = 0 To nCount - 1
                 ' Text length is the gap to the next text offset minus 4 trailing bytes, halved
                 ' for UTF-16. For example, offsets 0x100 and 0x10C give 4 chars. The last text
                 ' runs to the end of the file, which assumes offsets ascend.
-                MyStream.Position = pointer_size(h)
+                MyStream.Position = pointer_offset(h)
                 If (h = nCount - 1) Then
-                    schr = charTostring(tmpData.ReadChars((nLength - pointer_size(h) - 4) / 2))
+                    schr = charTostring(tmpData.ReadChars((nLength - pointer_offset(h) - 4) / 2))
                 Else
-                    schr = charTostring(tmpData.ReadChars((pointer_size(h + 1) - pointer_size(h) - 4) / 2))
+                    schr = charTostring(tmpData.ReadChars((pointer_offset(h + 1) - pointer_offset(h) - 4) / 2))
                 End If
                 ' Zero-pads the hex values to 8 digits for Int32 and 4 for Int16, so 0x1A becomes
                 ' 0000001A.
-                sTextIndex = String.Format("{0,8:G}", Hex(pointer_start(h))).Replace(" ", "0")
+                sTextID = String.Format("{0,8:G}", Hex(pointer_id(h))).Replace(" ", "0")
                 sCheck1 = String.Format("{0,4:G}", Hex(pointer_check(h))).Replace(" ", "0")
                 sTextName2 = String.Format("{0,4:G}", Hex(pointer_2name(h))).Replace(" ", "0")
-                sCheck2 = String.Format("{0,8:G}", Hex(pointer_size(h))).Replace(" ", "0")
+                sTextOffset = String.Format("{0,8:G}", Hex(pointer_offset(h))).Replace(" ", "0")
                 ' Each line reads "$TEXTnnnn,ID,field,field,offset:" followed by a tab and the
                 ' dialogue, matching the header's column order.
-                SaveText.WriteLine("$TEXT" & String.Format("{0:0000}", (h + 1)) & "," & sTextIndex & "," & sCheck1 & "," & sTextName2 & "," & sCheck2 & ":" & vbTab & schr)
+                SaveText.WriteLine("$TEXT" & String.Format("{0:0000}", (h + 1)) & "," & sTextID & "," & sCheck1 & "," & sTextName2 & "," & sTextOffset & ":" & vbTab & schr)
             Next
             tRultText.Text = "성공"
             SaveText.Close()
