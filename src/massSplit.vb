@@ -2,7 +2,6 @@ Imports System.IO
 
 Public Class massSplit
     Dim sFileName As String
-    Dim sFilePath As String
 
     ''' <summary>
     ''' Clears the previous selection first, so that if the dialog is cancelled no earlier file name
@@ -10,7 +9,6 @@ Public Class massSplit
     ''' </summary>
     Private Sub bFileOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bFileOpen.Click
         sFileName = ""
-        sFilePath = ""
         tFileName.Text = ""
         tRultText.Text = ""
         statusBar.Value = 0
@@ -65,9 +63,8 @@ Public Class massSplit
                 data_start = 40 * pointer_start.Count + 8
                 For h As Integer = 0 To pointer_start.Count - 1
                     tRultText.Text = pointer_name(h) & "....."
-                    MyStream.Position = Val(pointer_start(h)) + data_start
-                    Dim tmpData_B(pointer_size(h)) As Byte
-                    tmpData_B = tmpData.ReadBytes(pointer_size(h))
+                    MyStream.Position = pointer_start(h) + data_start
+                    Dim tmpData_B As Byte() = tmpData.ReadBytes(pointer_size(h))
                     Dim outPath As String = Path.GetFullPath(Path.Combine(tmpSavepath, pointer_name(h).ToString))
                     ' Only names that resolve strictly inside the chosen folder are written. Any
                     ' other entry is skipped without a message.

@@ -57,7 +57,7 @@ Public Class msdExtr
             sCheck1 = ""
             sTextName2 = ""
             sTextOffset = ""
-            Dim schr() As Char
+            Dim schr As String
             For h As Integer = 0 To nCount - 1
                 ' Text length is the gap to the next text offset minus 4 trailing bytes, halved
                 ' for UTF-16. For example, offsets 0x100 and 0x10C give 4 chars. The last text
